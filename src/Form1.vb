@@ -352,6 +352,8 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' The tray icon is taken down before the form goes, so nothing is left in the tray.
+        NotifyIcon1.Visible = False
     End Sub
 
 
