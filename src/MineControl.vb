@@ -80,7 +80,7 @@ Module MineControl
                             End Select
 
                     End Select
-                    Select Case B(2)
+                    Select Case StrConv(B(2), VbStrConv.Uppercase)
                         Case "B", "Q"
                             Dim T As String = System.Text.Encoding.GetEncoding(B(1)).GetString(Bt)
                             Select Case StrConv(B(1), VbStrConv.Uppercase)
@@ -160,7 +160,7 @@ Module MineControl
         TL = TitleCode.Length
         TT = StrConv(TitleCode, VbStrConv.Lowercase)
         For Count = 0 To B.Length - 1
-            R = B(Count).Split(":")
+            R = Split(B(Count), ":", 2)
             C1 = StrConv(Trim(R(0)), VbStrConv.Lowercase)
             If InStr(1, C1, TT) Then
                 If R.Length > 1 Then
@@ -169,7 +169,8 @@ Module MineControl
                 End If
             Else
                 If TFlag Then
-                    If InStr(1, B(Count), ":") Then
+                    ' A header or the blank line before the body ends the folded lines.
+                    If InStr(1, B(Count), ":") Or Trm(B(Count)) = "" Then
                         Exit For
                     Else
                         GSx.Add(B(Count))
@@ -205,7 +206,7 @@ Module MineControl
         Dim B As String() = Data.Split("<")
         Dim C As String
         If B.Length <> 2 Then
-            Return B(0)
+            Return Trim(B(0))
         End If
         C = Trim(Replace(B(1), ">", ""))
         Return C
