@@ -1,0 +1,85 @@
+Imports System.Text
+Imports MeBanSp
+
+''' <summary>Header decoding in MineControl, and Set.dat and Keyw.dat in SubRu.</summary>
+Public Class RuleTests
+    ''' <summary>A TOP answer as Popcontrpl hands it on.</summary>
+    Private Shared Function Top(ByVal ParamArray lines() As String) As String
+        Return "+OK" & vbCrLf & String.Join(vbCrLf, lines) & vbCrLf & "Date: Wed, 16 Dec 2026 10:00:00 +0900" & vbCrLf & vbCrLf & "body" & vbCrLf & "." & vbCrLf
+    End Function
+
+    <Fact>
+    Public Sub SubjectDecodesPlainBAndQWords()
+        Assert.Equal("Re: 未承諾広告", Trim(Subject(Top("Subject: Re: 未承諾広告"))))
+        Assert.Equal("未承諾広告", Subject(Top("Subject: " & Encoded("未承諾広告", "ISO-2022-JP"))))
+        Assert.Equal("未承諾広告", Subject(Top("Subject: " & Encoded("未承諾広告", "ISO-2022-JP", True))))
+        Assert.Equal("激安", Subject(Top("Subject: " & Encoded("激安", "Shift_JIS"))))
+        Assert.Equal("名番", Subject(Top("Subject: " & Encoded("名番", "utf-8").Replace("?B?", "?b?"))))
+        Assert.Equal("未承諾広告", Subject(Top("Subject: " & Encoded("未承諾", "ISO-2022-JP"), " " & Encoded("広告", "ISO-2022-JP"))))
+    End Sub
+
+    <Fact>
+    Public Sub SubjectFallsBackOnMislabelledUnknownAndMissingWords()
+        ' Shift-JIS bytes labelled ISO-2022-JP carry no ESC $ B and are read as Shift-JIS.
+        Assert.Equal("迷惑", Subject(Top("Subject: =?ISO-2022-JP?B?" & Convert.ToBase64String(Encoding.GetEncoding("Shift_JIS").GetBytes("迷惑")) & "?=")))
+        Assert.Equal("[ この形式はデコードできません ]", Subject(Top("Subject: =?utf-8?X?abc?=")))
+        Assert.Equal("-ERR NoSubject", Subject(Top("From: a@b.example")))
+    End Sub
+
+    <Fact>
+    Public Sub FromGivesAddressAndNameWithAndWithoutDisplayName()
+        Dim named = Top("From: " & Encoded("迷惑太郎", "ISO-2022-JP") & " <Taro@Spam.Example>")
+        Assert.Equal("Taro@Spam.Example", FromAdd(named))
+        Assert.Equal("迷惑太郎", FromName(named))
+        Assert.Equal("Sales Dept", FromName(Top("From: ""Sales Dept"" <sales@spam.example>")))
+        Dim bare = Top("From: bad@spam.example")
+        Assert.Equal("bad@spam.example", FromAdd(bare))
+        Assert.Equal("", FromName(bare))
+        Assert.Equal("-ERR Address", FromAdd(Top("Subject: x")))
+        Assert.Equal("-ERR NoAdress", FromName(Top("Subject: x")))
+    End Sub
+
+    <Fact>
+    Public Sub SetDatRoundTripsAndAShortOrMissingFileGivesEightSettings()
+        Fresh()
+        Setting = New String() {"2", "pop.example", "smtp.example", "太郎", "pass", "a@b.example", "c@d.example", "60"}
+        SaveData()
+        ReDim Setting(7)
+        LoadData()
+        Assert.Equal({"2", "pop.example", "smtp.example", "太郎", "pass", "a@b.example", "c@d.example", "60"}, Setting)
+        Setting = New String() {"1", "pop.example"}
+        SaveData()
+        LoadData()
+        Assert.Equal({"1", "pop.example", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing}, Setting)
+        File.Delete(Path.Combine(Application.StartupPath, "Set.dat"))
+        LoadData()
+        Assert.Equal(New String(7) {}, Setting)
+    End Sub
+
+    <Fact>
+    Public Sub KeywDatRoundTripsAndAShortOrMissingFileLoadsWhatIsThere()
+        Fresh()
+        KeyW(0, 0) = "spam"
+        KeyWLt(0, 0) = "3"
+        KeyWCt(0, 0) = "2026/12/16 10:00:00"
+        KeyW(3, 999) = "迷惑.example"
+        SlInd = 2
+        SaveDataB()
+        Dim dat = Path.Combine(Application.StartupPath, "Keyw.dat")
+        Dim saved = File.ReadAllBytes(dat)
+        Fresh()
+        File.WriteAllBytes(dat, saved)
+        LoadDataB()
+        Assert.Equal({"spam", "3", "2026/12/16 10:00:00", "迷惑.example"}, {KeyW(0, 0), KeyWLt(0, 0), KeyWCt(0, 0), KeyW(3, 999)})
+        Assert.Equal(2, SlInd)
+        Fresh()
+        File.WriteAllBytes(dat, saved.Take(4).ToArray)
+        LoadDataB()
+        Assert.Equal({"spam", Nothing, Nothing}, {KeyW(0, 0), KeyWLt(0, 0), KeyW(3, 999)})
+        Assert.Equal(0, SlInd)
+        Fresh()
+        SlInd = 1
+        LoadDataB()
+        Assert.Equal(1, SlInd)
+    End Sub
+End Class
