@@ -12,12 +12,10 @@ if [ -n "$pkgs" ]; then
   apt-get update -qq
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $pkgs >/dev/null
 fi
-pkill -f "dovecot -c $MAIL_DIR/" || true
-pkill -f "smtpd -f $MAIL_DIR/" || true
-sleep 1
+while pkill -f "(dovecot -c|smtpd -f) $MAIL_DIR/"; do sleep 0.5; done
 mkdir -p "$MAIL_DIR/run" "$MAIL_DIR/taro/cur" "$MAIL_DIR/taro/new" "$MAIL_DIR/taro/tmp"
-chown -R mail:mail "$MAIL_DIR"
-chown root:root "$MAIL_DIR/run"
+chown mail:mail "$MAIL_DIR"
+chown -R mail:mail "$MAIL_DIR/taro"
 echo 'taro:{PLAIN}taropass' > "$MAIL_DIR/passwd"
 cat > "$MAIL_DIR/dovecot.conf" <<CONF
 protocols = pop3
