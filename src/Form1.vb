@@ -188,12 +188,12 @@ Public Class Form1
             End Select
             If Trm(InpW) <> "" Then
                 Dim Ic As Integer
-                ' Each category holds at most 1000 keywords, and the first blank entry ends its
-                ' list.
+                ' Each category holds at most 1000 keywords. A blank entry, such as the one
+                ' SpamSett leaves for a repeated keyword, is skipped.
                 For Ic = 0 To 999
                     ComS = Trm(KeyW(Inds, Ic))
                     If ComS = "" Then
-                        Exit For
+                        Continue For
                     End If
                     Select Case Inds
                         ' Subject and sender name match when the keyword appears anywhere in them.

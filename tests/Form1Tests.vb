@@ -70,6 +70,12 @@ Public Class Form1Tests
     <Fact>
     Public Sub ScheduledCheckDeletesWhatMatchesLogsItAndCountsTheHits()
         UseMailbox("0", 2, "未承諾", "bad@spam.example", "迷惑", "spam.test")
+        ' Each keyword stands behind a blank slot, as SpamSett leaves a repeated keyword.
+        For i As Integer = 0 To 3
+            KeyW(i, 1) = KeyW(i, 0)
+            KeyW(i, 0) = ""
+        Next
+        SaveDataB()
         OnUi(Sub()
                  Dim f = StartForm1()
                  Assert.Equal("メッセージはありません。", f.NotifyIcon1.Text)
@@ -88,8 +94,8 @@ Public Class Form1Tests
         Array.Clear(KeyWLt, 0, KeyWLt.Length)
         LoadDataB()
         For i As Integer = 0 To 3
-            Assert.Equal("1", KeyWLt(i, 0))
-            Assert.True(IsDate(KeyWCt(i, 0)))
+            Assert.Equal("1", KeyWLt(i, 1))
+            Assert.True(IsDate(KeyWCt(i, 1)))
         Next
     End Sub
 
