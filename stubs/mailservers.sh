@@ -2,7 +2,8 @@
 # Local mail servers for trying and testing MeBanSp (not part of the program): dovecot-pop3d
 # serves POP3 on 127.0.0.1:110 and opensmtpd takes SMTP on 127.0.0.1:25, delivering every
 # address into the Maildir of its user name under MAIL_DIR, which POP3 serves.
-# Mailbox: user taro, password taropass; the program's settings name the server localhost.
+# Mailbox: user taro, password taropass; report@localhost's Maildir is made too, empty until a
+# first report. The program's settings name the server localhost.
 set -e
 MAIL_DIR=${MAIL_DIR:-/tmp/mebansp-mail}
 pkgs=""
@@ -13,9 +14,9 @@ if [ -n "$pkgs" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $pkgs >/dev/null
 fi
 while pkill -f "(dovecot -c|smtpd -f) $MAIL_DIR/"; do sleep 0.5; done
-mkdir -p "$MAIL_DIR/run" "$MAIL_DIR/taro/cur" "$MAIL_DIR/taro/new" "$MAIL_DIR/taro/tmp"
+mkdir -p "$MAIL_DIR/run" "$MAIL_DIR"/{taro,report}/{cur,new,tmp}
 chown mail:mail "$MAIL_DIR"
-chown -R mail:mail "$MAIL_DIR/taro"
+chown -R mail:mail "$MAIL_DIR/taro" "$MAIL_DIR/report"
 echo 'taro:{PLAIN}taropass' > "$MAIL_DIR/passwd"
 cat > "$MAIL_DIR/dovecot.conf" <<CONF
 protocols = pop3
