@@ -89,6 +89,7 @@ Public Class Popcontrpl
                     Strm.Write(Si, 0, Si.Length)
                     If Not ReadData(Data, 10000, vbCrLf & "." & vbCrLf) Then
                         EndRu("受信失敗")
+                        Return
                     End If
                     PStop = 0
                     RaiseEvent SendMsgTop(Data)
@@ -102,6 +103,7 @@ Public Class Popcontrpl
                             Strm.Write(Si, 0, Si.Length)
                             If Not ReadData(Data, 10000, vbCrLf & "." & vbCrLf) Then
                                 EndRu("読み込み失敗")
+                                Return
                             End If
                             RaiseEvent SendMsg(Data)
                         Case 9
@@ -110,6 +112,7 @@ Public Class Popcontrpl
                             Strm.Write(Si, 0, Si.Length)
                             If Not ReadData(Data, 10000, vbCrLf) Then
                                 EndRu("削除失敗")
+                                Return
                             End If
                     End Select
                 Next

@@ -183,6 +183,8 @@ Public Class Form1Tests
                  WaitIdle(f, "the stopped check")
                  Assert.True(f.強制受信ToolStripMenuItem.Enabled)
                  Pump(1500)
+                 ' The stopped deletion ends the check once, with its own error.
+                 Assert.Equal("削除失敗", f.NotifyIcon1.Text)
              End Sub)
         Assert.Equal(2, Mailbox.Length)
         Assert.Empty(Mailbox("report"))
