@@ -65,12 +65,17 @@ Module MineControl
         Try
             Dim B() As String
             IsoDec = ""
-            For Count As Integer = 0 To Data.Count - 1
-                B = Data(Count).ToString.Split("?")
+            ' The lines split into plain text and encoded words, which alternate: plain text at even
+            ' indices, one =?charset?encoding?text?= at odd ones.
+            Dim Pcs() As String = System.Text.RegularExpressions.Regex.Split( _
+             Join(Data.ToArray, ""), "(=\?[^?\s]*\?[^?\s]*\?[^?\s]*\?=)")
+            For Count As Integer = 0 To Pcs.Length - 1
+                B = If(Count Mod 2 = 0, New String() {Pcs(Count)}, Pcs(Count).Split("?"))
                 Try
                     Select Case B.Length
                         Case 1
-                            IsoDec &= B(0)
+                            ' Blanks before or between encoded words are not part of the text.
+                            If Trm(B(0)) <> "" Then IsoDec &= B(0)
                         Case Else
                             Select Case StrConv(B(2), VbStrConv.Uppercase)
                                 Case "B"
@@ -91,7 +96,6 @@ Module MineControl
                             End Select
 
                             IsoDec &= T
-                            IsoDec &= B(4)
                         Case Else
                             IsoDec &= "[ この形式はデコードできません ]"
                     End Select
@@ -103,9 +107,6 @@ Module MineControl
             IsoDec = Replace(IsoDec, vbCr, "")
             IsoDec = Replace(IsoDec, vbLf, "")
             IsoDec = Replace(IsoDec, vbTab, "")
-            IsoDec = Replace(IsoDec, "_", " ")
-            IsoDec = Replace(IsoDec, "=", "")
-            IsoDec = Replace(IsoDec, """", "")
         Catch Exce As Exception
             IsoDec = ""
         End Try
@@ -162,15 +163,15 @@ Module MineControl
         For Count = 0 To B.Length - 1
             R = Split(B(Count), ":", 2)
             C1 = StrConv(Trim(R(0)), VbStrConv.Lowercase)
-            If InStr(1, C1, TT) Then
+            If Trm(C1) = TT Then
                 If R.Length > 1 Then
                     GSx.Add(R(1))
                     TFlag = True
                 End If
             Else
                 If TFlag Then
-                    ' A header or the blank line before the body ends the folded lines.
-                    If InStr(1, B(Count), ":") Or Trm(B(Count)) = "" Then
+                    ' Folded lines start with a blank; a header or the blank line before the body ends them.
+                    If Not (Replace(B(Count), vbLf, "") Like "[ " & vbTab & "]*") Or Trm(B(Count)) = "" Then
                         Exit For
                     Else
                         GSx.Add(B(Count))
@@ -193,7 +194,8 @@ Module MineControl
         If B.Length <> 2 Then
             Return ""
         End If
-        C = Trim(B(0))
+        ' The quotes of a quoted display name are not part of the name.
+        C = Trim(Replace(B(0), """", ""))
         Return C
     End Function
     ''' <summary>
@@ -233,12 +235,14 @@ Module MineControl
             Soti = 0
             B = BtData.Split("=")
             For Count = 0 To B.Length - 1
-                C1 = Trim(B(Count))
+                ' In Q encoding an underscore stands for a space.
+                C1 = Replace(Trim(B(Count)), "_", " ")
                 Select Case Len(C1)
                     Case 0
                         '無視
                     Case 1
-                        If InStr(HxS, C1) = 0 Then
+                        ' The text before the first "=" is never a hex code.
+                        If Count = 0 OrElse InStr(HxS, C1) = 0 Then
                             Bt(Soti) = Asc(C1)
                         Else
                             Bt(Soti) = "&H" & C1
@@ -247,7 +251,7 @@ Module MineControl
                     Case Else
                         C2 = Mid(C1, 1, 1)
                         C3 = Mid(C1, 2, 1)
-                        If InStr(HxS, C2) = 0 Then
+                        If Count = 0 OrElse InStr(HxS, C2) = 0 Then
                             Bt(Soti) = Asc(C2)
                             Soti += 1
                             Bt(Soti) = Asc(C3)

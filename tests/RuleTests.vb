@@ -16,6 +16,14 @@ Public Class RuleTests
         Assert.Equal("激安", Subject(Top("Subject: " & Encoded("激安", "Shift_JIS"))))
         Assert.Equal("名番", Subject(Top("Subject: " & Encoded("名番", "utf-8").Replace("?B?", "?b?"))))
         Assert.Equal("未承諾広告", Subject(Top("Subject: " & Encoded("未承諾", "ISO-2022-JP"), " " & Encoded("広告", "ISO-2022-JP"))))
+        ' Text around and between encoded words, and plain text with ?, _, = and quotes, stays.
+        Assert.Equal("Re: 未承諾広告 (2)", Trim(Subject(Top("Subject: Re: " & Encoded("未承諾", "ISO-2022-JP") & " " & Encoded("広告", "ISO-2022-JP") & " (2)"))))
+        Assert.Equal("Why? a_b = ""c""", Trim(Subject(Top("Subject: Why? a_b = ""c"""))))
+        Assert.Equal("広告_セール", Subject(Top("Subject: " & Encoded("広告_セール", "utf-8"))))
+        ' In Q text, _ is a space and letters before the first = are letters.
+        Assert.Equal("ABあ x", Subject(Top("Subject: =?utf-8?Q?AB=E3=81=82_x?=")))
+        ' A folded line holding a colon still belongs to the subject.
+        Assert.Equal("Meeting about: budget", Trim(Subject(Top("Subject: Meeting", " about: budget"))))
     End Sub
 
     <Fact>
@@ -35,6 +43,10 @@ Public Class RuleTests
         Dim bare = Top("From: bad@spam.example")
         Assert.Equal("bad@spam.example", FromAdd(bare))
         Assert.Equal("", FromName(bare))
+        ' Only the From header itself counts, not one whose name ends in From.
+        Dim resent = Top("Resent-From: other@else.example", "From: Hachi <hachi@good.example>")
+        Assert.Equal("hachi@good.example", FromAdd(resent))
+        Assert.Equal("Hachi", FromName(resent))
         Assert.Equal("-ERR Address", FromAdd(Top("Subject: x")))
         Assert.Equal("-ERR NoAdress", FromName(Top("Subject: x")))
     End Sub
