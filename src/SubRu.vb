@@ -157,13 +157,13 @@ Module SubRu
             SlInd = CInt(Val(slInd0(4)))
             For i As Integer = 0 To 3
                 Dim tmpIn() As String = _
-                 slInd0(i).Split(ChrW(9))
-                ' Missing records and fields become Nothing, so a short or older file still fills
-                ' all 4 x 1,000 slots.
+                 Split(slInd0(i), ChrW(9))
+                ' Split gives a missing list or record one empty field and ReDim pads the rest with
+                ' Nothing, so a short or older file still fills all 4 x 1,000 slots.
                 ReDim Preserve tmpIn(999)
                 For j As Integer = 0 To 999
                     Dim tmpIn1() As _
-                     String = tmpIn(j).Split(ChrW(10))
+                     String = Split(tmpIn(j), ChrW(10))
                     ReDim Preserve tmpIn1(2)
                     KeyW(i, j) = tmpIn1(0)
                     KeyWLt(i, j) = tmpIn1(1)

@@ -84,10 +84,10 @@ Public Class RuleTests
         LoadDataB()
         Assert.Equal({"spam", "3", "2026/12/16 10:00:00", "迷惑.example"}, {KeyW(0, 0), KeyWLt(0, 0), KeyWCt(0, 0), KeyW(3, 999)})
         Assert.Equal(2, SlInd)
-        Fresh()
+        ' A short file clears the slots that it does not hold.
         File.WriteAllBytes(dat, saved.Take(4).ToArray)
         LoadDataB()
-        Assert.Equal({"spam", Nothing, Nothing}, {KeyW(0, 0), KeyWLt(0, 0), KeyW(3, 999)})
+        Assert.Equal({"spam", Nothing, ""}, {KeyW(0, 0), KeyWLt(0, 0), KeyW(3, 999)})
         Assert.Equal(0, SlInd)
         Fresh()
         SlInd = 1
