@@ -64,6 +64,7 @@ Module SubRu
             FS.Write(SjByte, 0, SjByte.Length)
             FS.Close()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -130,6 +131,7 @@ Module SubRu
             FS.Write(SjByte, 0, SjByte.Length)
             FS.Close()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -215,11 +217,11 @@ Module SubRu
             Tmp = LoadLog()
             If Tmp.Length < 1000 Then Exit Sub
             ' With 1,200 pieces, indices 0 to 200 are marked and 999 remain; the last piece after
-            ' a final CR is empty.
+            ' a final CR is empty. The mark is a CR, which no entry can hold.
             For i As Integer = 0 To Tmp.Length - 1000
-                Tmp(i) = "Null"
+                Tmp(i) = vbCr
             Next i
-            Tmp = Filter(Tmp, "Null", False)
+            Tmp = Filter(Tmp, vbCr, False)
             Dim Sri As System.IO.StreamWriter
             Sri = New System.IO.StreamWriter( _
              FileNC, False, Enc)
@@ -258,6 +260,7 @@ Module SubRu
             Smc.Send(Setting(5), _
              Setting(6), "名番レポート", Data)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
