@@ -170,7 +170,8 @@ Module MineControl
                 End If
             Else
                 If TFlag Then
-                    ' Folded lines start with a blank; a header or the blank line before the body ends them.
+                    ' Folded lines start with a blank; a header or the blank line before the body
+                    ' ends them.
                     If Not (Replace(B(Count), vbLf, "") Like "[ " & vbTab & "]*") Or Trm(B(Count)) = "" Then
                         Exit For
                     Else
