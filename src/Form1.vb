@@ -4,7 +4,7 @@ Public Class Form1
     Private IcB As Icon = My.Resources.Icon2
     Private IcC As Icon = My.Resources.Icon3
     Private IcD As Icon = My.Resources.Icon4
-    Private WithEvents Poc As New Popcontrpl()
+    Private WithEvents Poc As New PopControl()
     Private Trd As Thread
     Private MemoryMailCount As Integer
     Private BeforeMailCount As Integer

@@ -1,6 +1,6 @@
 Public Class SpamSett
     Private Lv(5) As System.Windows.Forms.ListView
-    Private WithEvents Poc As New Popcontrpl
+    Private WithEvents Poc As New PopControl
     Private Trd As System.Threading.Thread
     Private ReadingFlg As Boolean
 
@@ -456,10 +456,10 @@ Public Class SpamSett
     Private Sub AddMail(ByVal Data As String)
         Dim i As Integer, j As String
         With Lv(4)
-            With .Items.Add(Trim(MineControl.Subject(Data)))
-                j = Trim(MineControl.FromAdd(Data))
+            With .Items.Add(Trim(MimeControl.Subject(Data)))
+                j = Trim(MimeControl.FromAdd(Data))
                 .SubItems.Add(j)
-                .SubItems.Add(Trim(MineControl.FromName(Data)))
+                .SubItems.Add(Trim(MimeControl.FromName(Data)))
                 ' The server column is the text after the first "@": "user@host" gives "host".
                 ' Padding to two elements gives an address without "@" an empty server instead of
                 ' an index error.
@@ -505,10 +505,10 @@ Public Class SpamSett
                     Sr.Close()
                     With Lv(4)
                         Dim j As Integer, b As String
-                        With .Items.Add(Trim(MineControl.Subject(Da)))
-                            b = Trim(MineControl.FromAdd(Da))
+                        With .Items.Add(Trim(MimeControl.Subject(Da)))
+                            b = Trim(MimeControl.FromAdd(Da))
                             .SubItems.Add(b)
-                            .SubItems.Add(Trim(MineControl.FromName(Da)))
+                            .SubItems.Add(Trim(MimeControl.FromName(Da)))
                             Dim ab() As String = b.Split("@"c)
                             ReDim Preserve ab(1)
                             .SubItems.Add(Trim(ab(1)))

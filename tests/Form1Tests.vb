@@ -1,7 +1,7 @@
 Imports System.Text
 Imports MeBanSp
 
-''' <summary>The tray program's jobs, through Form1 and Popcontrpl against the local mail servers.</summary>
+''' <summary>The tray program's jobs, through Form1 and PopControl against the local mail servers.</summary>
 Public Class Form1Tests
     Private Shared Function WaitForm(Of T As Form)() As T
         WaitFor(Function() OpenForm(Function(d) TypeOf d Is T) IsNot Nothing, GetType(T).Name)

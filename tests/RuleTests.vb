@@ -1,9 +1,9 @@
 Imports System.Text
 Imports MeBanSp
 
-''' <summary>Header decoding in MineControl, and Set.dat and Keyw.dat in SubRu.</summary>
+''' <summary>Header decoding in MimeControl, and Set.dat and Keyw.dat in SubRu.</summary>
 Public Class RuleTests
-    ''' <summary>A TOP answer as Popcontrpl hands it on.</summary>
+    ''' <summary>A TOP answer as PopControl hands it on.</summary>
     Private Shared Function Top(ByVal ParamArray lines() As String) As String
         Return "+OK" & vbCrLf & String.Join(vbCrLf, lines) & vbCrLf & "Date: Wed, 16 Dec 2026 10:00:00 +0900" & vbCrLf & vbCrLf & "body" & vbCrLf & "." & vbCrLf
     End Function

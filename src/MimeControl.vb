@@ -1,4 +1,4 @@
-Module MineControl
+Module MimeControl
     Dim HxS As String = "0123456789ABCDEF"
 
 

@@ -2,9 +2,8 @@ Imports System.Net.Sockets
 Imports System.IO
 Imports System.Text
 Imports System.Threading
-Imports MeBanSp.MineControl
 
-Public Class Popcontrpl
+Public Class PopControl
     Dim TcpCl As TcpClient
     Dim Strm As NetworkStream
     Dim Enc As System.Text.Encoding = System.Text.Encoding.ASCII 'よくわかんないのでASCII固定
