@@ -17,30 +17,30 @@ Public Class Form1
         With Poc
             .PopStart = True
             .PopServer = Setting(1)
-            .StmpServer = Setting(2)
+            .SmtpServer = Setting(2)
             .UserName = Setting(3)
-            .PassWard = Setting(4)
-            .MailAdress = Setting(5)
+            .Password = Setting(4)
+            .MailAddress = Setting(5)
         End With
         Timer1.Enabled = False
         ' A fresh log list for each run. It is filled by SendMsgTop.
         LogM = New ArrayList
         'スレッドオブジェクトの生成
-        Trd = New Thread(AddressOf RedStart)
+        Trd = New Thread(AddressOf ReadStart)
         ' As a background thread it does not keep the process alive after Application.Exit.
         Trd.IsBackground = True
         Trd.Start()
 
     End Sub
     '取得スレッドルーチン
-    Private Sub RedStart()
+    Private Sub ReadStart()
         Poc.ReadStart()
     End Sub
     '終了イベント
     Private Sub Poc_PopEnd(ByVal Data As String) Handles Poc.PopEnd
         '別スレッドからタスクトレイのアイコンを制御するデリゲートをコール
         Try
-            Dim ChText As New ChangeText(AddressOf ChangeSattus)
+            Dim ChText As New ChangeText(AddressOf ChangeStatus)
             Dim TmOn As New TimerOn(AddressOf TimerSetOn)
             Dim MdRst As New MdReset(AddressOf M_Rst)
             Dim StrMessage As String
@@ -117,7 +117,7 @@ Public Class Form1
         Catch Ex As Exception
             ' After any exception the menus and timer are still restored, so periodic checks
             ' continue.
-            Dim ChText As New ChangeText(AddressOf ChangeSattus)
+            Dim ChText As New ChangeText(AddressOf ChangeStatus)
             Dim TmOn As New TimerOn(AddressOf TimerSetOn)
             Dim MdRst As New MdReset(AddressOf M_Rst)
             Me.Invoke(ChText, New Object() {3, "例外エラー"})
@@ -126,7 +126,7 @@ Public Class Form1
         End Try
     End Sub
     Private Sub Poc_PopError(ByVal Data As String) Handles Poc.PopError
-        Dim ChText As New ChangeText(AddressOf ChangeSattus)
+        Dim ChText As New ChangeText(AddressOf ChangeStatus)
         Dim TmOn As New TimerOn(AddressOf TimerSetOn)
         Dim MdRst As New MdReset(AddressOf M_Rst)
         Me.Invoke(ChText, New Object() {3, Data})
@@ -138,7 +138,7 @@ Public Class Form1
     ''' Me.Invoke.
     ''' </summary>
     Private Sub Poc_PopMsg(ByVal Data As String) Handles Poc.PopMsg
-        Dim ChText As New ChangeText(AddressOf ChangeSattus)
+        Dim ChText As New ChangeText(AddressOf ChangeStatus)
         Me.Invoke(ChText, New Object() {1, Data})
     End Sub
     Private Sub Poc_SendMsg(ByVal Data As String) Handles Poc.SendMsg
@@ -246,7 +246,7 @@ Public Class Form1
     ''' <summary>
     ''' Icon 0 means no messages left, 1 a run in progress, 2 messages remain and 3 an error.
     ''' </summary>
-    Private Sub ChangeSattus(ByVal Icon As Integer, ByVal Data As String)
+    Private Sub ChangeStatus(ByVal Icon As Integer, ByVal Data As String)
         With NotifyIcon1
             .Text = Data
             Select Case Icon

@@ -44,7 +44,7 @@ Module MimeControl
         Return AdssA(IsoDec(TL))
     End Function
 
-    Public Function Hnbun(ByVal Data As String) As String
+    Public Function Honbun(ByVal Data As String) As String
         Dim BL() As String = Split(Data, vbCrLf & vbCrLf)
         If BL.Length = 0 Or BL.Length = 1 Then
             Return ""

@@ -15,10 +15,10 @@ Public Class PopControl
     Public PopStart As Boolean '接続開始フラグ
     Public PStop As Integer 'PopStop 一時停止フラグ
     'PopServer POPサーバ
-    'StmpServer SMTPサーバ
+    'SmtpServer SMTPサーバ
     'UserName ユーザーネーム
-    'PassWard パスワード
-    Public PopServer, StmpServer, UserName, PassWard, MailAdress As String '接続データ
+    'Password パスワード
+    Public PopServer, SmtpServer, UserName, Password, MailAddress As String '接続データ
     Public Delegate Sub PopEvent(ByVal Data As String)
     Public Event PopMsg As PopEvent '読み込み中などの情報を渡すデリゲート
     Public Event PopError As PopEvent 'エラーを渡すデリゲート
@@ -56,7 +56,7 @@ Public Class PopControl
                 Return
             End If
             RaiseEvent PopMsg("パスワード認証中")
-            Si = Enc.GetBytes("PASS " & PassWard & vbCrLf)
+            Si = Enc.GetBytes("PASS " & Password & vbCrLf)
             Strm.Write(Si, 0, Si.Length)
             If Not ReadData(Data, 10000, vbCrLf) Then
                 EndRu("パスワード認証失敗")
@@ -157,7 +157,7 @@ Public Class PopControl
             Redata = ""
             Do
                 If Not PopStart Then
-                    Redata = "-ERR Cyancel"
+                    Redata = "-ERR Cancel"
                     Return False
                 End If
                 If Not Strm.DataAvailable Then
@@ -190,7 +190,7 @@ Public Class PopControl
             End If
         Catch Exce As Exception
             MsgBox(Exce.ToString)
-            Redata = "-ERR UnKnounError"
+            Redata = "-ERR UnknownError"
             Return False
         End Try
 

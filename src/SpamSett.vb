@@ -388,19 +388,19 @@ Public Class SpamSett
         With Poc
             .PopStart = True
             .PopServer = Setting(1)
-            .StmpServer = Setting(2)
+            .SmtpServer = Setting(2)
             .UserName = Setting(3)
-            .PassWard = Setting(4)
-            .MailAdress = Setting(5)
+            .Password = Setting(4)
+            .MailAddress = Setting(5)
         End With
 
-        Trd = New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf RedStart))
+        Trd = New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf ReadStart))
         ' A background thread does not keep the process alive after the forms close.
         Trd.IsBackground = True
         Trd.Start()
 
     End Sub
-    Private Sub RedStart()
+    Private Sub ReadStart()
         Poc.ReadStart()
     End Sub
 
@@ -409,14 +409,14 @@ Public Class SpamSett
     ''' and PopError finish with PoEndRu, which resets the button and ReadingFlg.
     ''' </summary>
     Private Sub Poc_PopEnd(ByVal Data As String) Handles Poc.PopEnd
-        Dim aa As New ChangeText(AddressOf ChangeSattus)
+        Dim aa As New ChangeText(AddressOf ChangeStatus)
         Dim abc As New PopEndRu(AddressOf PoEndRu)
         Me.Invoke(aa, "読み込み完了")
         Me.Invoke(abc)
 
     End Sub
     Private Sub Poc_PopError(ByVal Data As String) Handles Poc.PopError
-        Dim aa As New ChangeText(AddressOf ChangeSattus)
+        Dim aa As New ChangeText(AddressOf ChangeStatus)
         Dim abc As New PopEndRu(AddressOf PoEndRu)
         Me.Invoke(aa, Data)
         Me.Invoke(abc)
@@ -426,7 +426,7 @@ Public Class SpamSett
 
     Private Sub Poc_PopMsg(ByVal Data As String) Handles Poc.PopMsg
 
-        Dim aa As New ChangeText(AddressOf ChangeSattus)
+        Dim aa As New ChangeText(AddressOf ChangeStatus)
         Me.Invoke(aa, Data)
     End Sub
 
@@ -434,7 +434,7 @@ Public Class SpamSett
     End Sub
 
     Private Sub Poc_SendMsgCnt(ByVal Data As String) Handles Poc.SendMsgCnt
-        Dim aa As New ChangeText(AddressOf ChangeSattus)
+        Dim aa As New ChangeText(AddressOf ChangeStatus)
         ' Zero new messages sets PStop to 1, the same value SendMsgTop sets after each header. Any
         ' other count sets 2.
         If Val(Data) = 0 Then
@@ -477,7 +477,7 @@ Public Class SpamSett
 
     End Sub
 
-    Private Sub ChangeSattus(ByVal Data As String)
+    Private Sub ChangeStatus(ByVal Data As String)
         Label6.Text = Data
     End Sub
 
