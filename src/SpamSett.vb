@@ -61,7 +61,7 @@ Public Class SpamSett
     ''' form.
     ''' </summary>
     Private Sub SpamSett_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If ReadingFlg = True Then
+        If ReadingFlg Then
             e.Cancel = True
         End If
     End Sub
@@ -90,7 +90,7 @@ Public Class SpamSett
             .SelectedIndex = SlInd
         End With
 
-        Dim i As Integer, j As Integer, b As Integer, c As String, d() As String, g() As String
+        Dim i As Integer, j As Integer, Days As Integer, Cell As String, Logs() As String, Fields() As String
         For i = 0 To 3
             With Lv(i)
                 .Clear()
@@ -104,21 +104,21 @@ Public Class SpamSett
                     .Add("最終検知日", -2, HorizontalAlignment.Left)
                 End With
                 For j = 0 To 999
-                    c = Trm(KeyW(i, j))
-                    If c <> "" Then
-                        With .Items.Add(c)
-                            c = Trm(KeyWCt(i, j))
+                    Cell = Trm(KeyW(i, j))
+                    If Cell <> "" Then
+                        With .Items.Add(Cell)
+                            Cell = Trm(KeyWCt(i, j))
                             ' A missing date counts as today, so the entry shows an age of 0 days.
-                            If c = "" Then c = Now.ToString
-                            b = DateDiff(DateInterval.Day, CDate(c), Now)
+                            If Cell = "" Then Cell = Now.ToString
+                            Days = DateDiff(DateInterval.Day, CDate(Cell), Now)
                             With .SubItems
                                 .Add(Val(KeyWLt(i, j)).ToString)
-                                .Add(c)
+                                .Add(Cell)
                             End With
-                            If b > 30 Then .ForeColor = Color.Green
+                            If Days > 30 Then .ForeColor = Color.Green
                             ' Checked after the 30-day test so that older entries end up blue, not
                             ' green.
-                            If b > 90 Then .ForeColor = Color.Blue
+                            If Days > 90 Then .ForeColor = Color.Blue
                         End With
                     End If
                 Next
@@ -129,7 +129,7 @@ Public Class SpamSett
                 Next
             End With
         Next
-        d = LoadLog()
+        Logs = LoadLog()
         With ListView2
             .Clear()
             .View = View.Details
@@ -144,17 +144,17 @@ Public Class SpamSett
                 .Add("タイトル", -2, HorizontalAlignment.Left)
             End With
 
-            For i = 0 To d.Length - 1
+            For i = 0 To Logs.Length - 1
                 ' Log fields are tab-separated. Padding to five fields keeps short lines from
                 ' failing. The fields are shown in the order 4, 3, 1, 2, 0.
-                g = d(i).Split(Chr(9))
-                ReDim Preserve g(4)
-                With .Items.Add(g(4))
+                Fields = Logs(i).Split(vbTab)
+                ReDim Preserve Fields(4)
+                With .Items.Add(Fields(4))
                     With .SubItems
-                        .Add(g(3))
-                        .Add(g(1))
-                        .Add(g(2))
-                        .Add(g(0))
+                        .Add(Fields(3))
+                        .Add(Fields(1))
+                        .Add(Fields(2))
+                        .Add(Fields(0))
                     End With
                 End With
             Next
@@ -394,7 +394,7 @@ Public Class SpamSett
             .MailAddress = Setting(5)
         End With
 
-        Trd = New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf ReadStart))
+        Trd = New System.Threading.Thread(AddressOf ReadStart)
         ' A background thread does not keep the process alive after the forms close.
         Trd.IsBackground = True
         Trd.Start()
@@ -409,36 +409,36 @@ Public Class SpamSett
     ''' and PopError finish with PoEndRu, which resets the button and ReadingFlg.
     ''' </summary>
     Private Sub Poc_PopEnd(ByVal Data As String) Handles Poc.PopEnd
-        Dim aa As New ChangeText(AddressOf ChangeStatus)
-        Dim abc As New PopEndRu(AddressOf PoEndRu)
-        Me.Invoke(aa, "読み込み完了")
-        Me.Invoke(abc)
+        Dim ChText As New ChangeText(AddressOf ChangeStatus)
+        Dim PoEnd As New PopEndRu(AddressOf PoEndRu)
+        Me.Invoke(ChText, "読み込み完了")
+        Me.Invoke(PoEnd)
 
     End Sub
     Private Sub Poc_PopError(ByVal Data As String) Handles Poc.PopError
-        Dim aa As New ChangeText(AddressOf ChangeStatus)
-        Dim abc As New PopEndRu(AddressOf PoEndRu)
-        Me.Invoke(aa, Data)
-        Me.Invoke(abc)
+        Dim ChText As New ChangeText(AddressOf ChangeStatus)
+        Dim PoEnd As New PopEndRu(AddressOf PoEndRu)
+        Me.Invoke(ChText, Data)
+        Me.Invoke(PoEnd)
 
     End Sub
 
 
     Private Sub Poc_PopMsg(ByVal Data As String) Handles Poc.PopMsg
 
-        Dim aa As New ChangeText(AddressOf ChangeStatus)
-        Me.Invoke(aa, Data)
+        Dim ChText As New ChangeText(AddressOf ChangeStatus)
+        Me.Invoke(ChText, Data)
     End Sub
 
     Private Sub Poc_SendMsg(ByVal Data As String) Handles Poc.SendMsg
     End Sub
 
     Private Sub Poc_SendMsgCnt(ByVal Data As String) Handles Poc.SendMsgCnt
-        Dim aa As New ChangeText(AddressOf ChangeStatus)
+        Dim ChText As New ChangeText(AddressOf ChangeStatus)
         ' Zero new messages sets PStop to 1, the same value SendMsgTop sets after each header. Any
         ' other count sets 2.
         If Val(Data) = 0 Then
-            Me.Invoke(aa, "新着メッセージなし")
+            Me.Invoke(ChText, "新着メッセージなし")
             Poc.PStop = 1
         Else
             Poc.PStop = 2
@@ -447,25 +447,25 @@ Public Class SpamSett
     End Sub
 
     Private Sub Poc_SendMsgTop(ByVal Data As String) Handles Poc.SendMsgTop
-        Dim aa As New ChangeText(AddressOf AddMail)
+        Dim AddM As New ChangeText(AddressOf AddMail)
         ' Invoke waits for AddMail to finish, so the row exists before PStop is set.
-        Me.Invoke(aa, Data)
+        Me.Invoke(AddM, Data)
         Poc.PStop = 1
     End Sub
 
     Private Sub AddMail(ByVal Data As String)
-        Dim i As Integer, j As String
+        Dim i As Integer, Adr As String
         With Lv(4)
             With .Items.Add(Trim(MimeControl.Subject(Data)))
-                j = Trim(MimeControl.FromAdd(Data))
-                .SubItems.Add(j)
+                Adr = Trim(MimeControl.FromAdd(Data))
+                .SubItems.Add(Adr)
                 .SubItems.Add(Trim(MimeControl.FromName(Data)))
                 ' The server column is the text after the first "@": "user@host" gives "host".
                 ' Padding to two elements gives an address without "@" an empty server instead of
                 ' an index error.
-                Dim a() As String = j.Split("@"c)
-                ReDim Preserve a(1)
-                .SubItems.Add(Trim(a(1)))
+                Dim Parts() As String = Adr.Split("@"c)
+                ReDim Preserve Parts(1)
+                .SubItems.Add(Trim(Parts(1)))
             End With
 
             For i = 0 To .Columns.Count - 1
@@ -499,19 +499,19 @@ Public Class SpamSett
             Dim i As Integer
             Dim filePath() As String = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
             For i = 0 To filePath.Length - 1
-                If System.IO.File.Exists(filePath(i)) = True Then
+                If System.IO.File.Exists(filePath(i)) Then
                     Dim Sr As New System.IO.StreamReader(filePath(i), DfEnc)
                     Dim Da As String = Sr.ReadToEnd()
                     Sr.Close()
                     With Lv(4)
-                        Dim j As Integer, b As String
+                        Dim j As Integer, Adr As String
                         With .Items.Add(Trim(MimeControl.Subject(Da)))
-                            b = Trim(MimeControl.FromAdd(Da))
-                            .SubItems.Add(b)
+                            Adr = Trim(MimeControl.FromAdd(Da))
+                            .SubItems.Add(Adr)
                             .SubItems.Add(Trim(MimeControl.FromName(Da)))
-                            Dim ab() As String = b.Split("@"c)
-                            ReDim Preserve ab(1)
-                            .SubItems.Add(Trim(ab(1)))
+                            Dim Parts() As String = Adr.Split("@"c)
+                            ReDim Preserve Parts(1)
+                            .SubItems.Add(Trim(Parts(1)))
                         End With
 
                         For j = 0 To .Columns.Count - 1
@@ -533,7 +533,7 @@ Public Class SpamSett
     ''' raised for it.
     ''' </summary>
     Private Sub ListView6_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView6.DragEnter
-        If e.Data.GetDataPresent(DataFormats.FileDrop) = True Then
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
         End If
     End Sub
