@@ -9,8 +9,8 @@ Public Class Form1
     Private MemoryMailCount As Integer
     Private BeforeMailCount As Integer
     Private SendMsg As ArrayList
-    Private Sflg As Boolean
-    Private Tflg As Boolean
+    Private QuietFlg As Boolean
+    Private ForcedFlg As Boolean
     Private LogM As ArrayList
     '全体起動ルーチン
     Private Sub ReStart()
@@ -59,9 +59,9 @@ Public Class Form1
             Else
                 Me.Invoke(ChText, New Object() {2, StrMessage})
             End If
-            ' Sflg is set for runs started from Load or a settings dialog, so those runs neither
+            ' QuietFlg is set for runs started from Load or a settings dialog, so those runs neither
             ' show nor send a summary.
-            If Not Sflg Then
+            If Not QuietFlg Then
                 Dim Indx As Integer
                 Dim TitlW As String
                 '送信処理
@@ -95,7 +95,7 @@ Public Class Form1
                         Next
                 End Select
                 ' A forced receive shows the summary in a message box instead of mailing it.
-                If Tflg Then
+                If ForcedFlg Then
                     MsgBox(StrMessage, MsgBoxStyle.Information, "強制受信")
                 Else
                     ' "0" turns sending off. Any other value sends at least the count line.
@@ -156,7 +156,7 @@ Public Class Form1
     End Sub
     Private Sub Poc_SendMsgTop(ByVal Data As String) Handles Poc.SendMsgTop
         '対象メールであるかチェック
-        Dim Vflg As Boolean
+        Dim HitFlg As Boolean
         Dim Inds As Integer
         Dim ComS As String
         Dim InpW As String
@@ -200,14 +200,14 @@ Public Class Form1
                         ' Address and server must be equal to the keyword.
                         Case 0, 2
                             If InStr(InpW, ComS) <> 0 Then
-                                Vflg = True
+                                HitFlg = True
                             End If
                         Case 1, 3
                             If InpW = ComS Then
-                                Vflg = True
+                                HitFlg = True
                             End If
                     End Select
-                    If Vflg Then
+                    If HitFlg Then
                         '確認を求める
                         If SlInd = 1 Then
                             Cmt = "削除対象のメールを検知しました。" & vbLf & vbLf & "題名:" & Subject(Data) & vbLf & "送信者:" & FromName(Data) & vbLf & "アドレス:" & FromAdd(Data) & vbLf & vbLf & "削除理由：" & Vall(Inds) & vbLf & KeyW(Inds, Ic) & vbLf & vbLf & "削除しますか？"
@@ -232,7 +232,7 @@ Public Class Form1
                             KeyWLt(Inds, Ic) = Val(KeyWLt(Inds, Ic)) + 1
                             KeyWCt(Inds, Ic) = Now.ToString
                         End If
-                        ' Only the first matching keyword is acted on, so Vflg never needs
+                        ' Only the first matching keyword is acted on, so HitFlg never needs
                         ' resetting.
                         Exit Sub
                     End If
@@ -265,8 +265,8 @@ Public Class Form1
 
     Private Sub 強制受信ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 強制受信ToolStripMenuItem.Click
         With Me.強制受信ToolStripMenuItem
-            Sflg = False
-            Tflg = True
+            QuietFlg = False
+            ForcedFlg = True
             ' While a run is active the item reads "中止". Clicking it then clears PopStart and
             ' disables the item until M_Rst.
             If .Text = "強制受信" Then
@@ -307,8 +307,8 @@ Public Class Form1
         End With
         NotifyIcon1.Visible = True
         M_Set()
-        Sflg = True
-        Tflg = False
+        QuietFlg = True
+        ForcedFlg = False
         ReStart()
     End Sub
 
@@ -340,15 +340,13 @@ Public Class Form1
 
     End Sub
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Sflg = False
-        Tflg = False
+        QuietFlg = False
+        ForcedFlg = False
         ' The timer stays off until TimerSetOn runs at the end of the run.
         Timer1.Enabled = False
-        With Me.強制受信ToolStripMenuItem
-            M_Set()
-            Poc.PopStart = True
-            ReStart()
-        End With
+        M_Set()
+        Poc.PopStart = True
+        ReStart()
     End Sub
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -376,8 +374,8 @@ Public Class Form1
             .Interval = Val(Setting(7)) * 1000
         End With
         M_Set()
-        Sflg = True
-        Tflg = False
+        QuietFlg = True
+        ForcedFlg = False
         ReStart()
     End Sub
 
@@ -389,8 +387,8 @@ Public Class Form1
         ShrSet.ShowDialog()
         NotifyIcon1.Visible = True
         M_Set()
-        Sflg = True
-        Tflg = False
+        QuietFlg = True
+        ForcedFlg = False
         ReStart()
     End Sub
 End Class
