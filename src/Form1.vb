@@ -219,9 +219,9 @@ Public Class Form1
                                 Poc.PStop = 9
                                 LogM.Add(Subject(Data) & vbTab & FromName(Data) & vbTab & FromAdd(Data) & vbTab & Vall(Inds) & "(" & KeyW(Inds, Ic) & ")" & vbTab & Now.ToString)
                                 ' Val makes a blank counter count as 0, so the first hit stores 1.
-                                ' KeyWCt keeps the time of the last hit.
-                                KeyWLt(Inds, Ic) = Val(KeyWLt(Inds, Ic)) + 1
-                                KeyWCt(Inds, Ic) = Now.ToString
+                                ' KeyWDate keeps the time of the last hit.
+                                KeyWCnt(Inds, Ic) = Val(KeyWCnt(Inds, Ic)) + 1
+                                KeyWDate(Inds, Ic) = Now.ToString
                             Else
                                 SendMsg.Add(Data)
                                 Poc.PStop = 1
@@ -229,8 +229,8 @@ Public Class Form1
                         Else
                             Poc.PStop = 9
                             LogM.Add(Subject(Data) & vbTab & FromName(Data) & vbTab & FromAdd(Data) & vbTab & Vall(Inds) & "(" & KeyW(Inds, Ic) & ")" & vbTab & Now.ToString)
-                            KeyWLt(Inds, Ic) = Val(KeyWLt(Inds, Ic)) + 1
-                            KeyWCt(Inds, Ic) = Now.ToString
+                            KeyWCnt(Inds, Ic) = Val(KeyWCnt(Inds, Ic)) + 1
+                            KeyWDate(Inds, Ic) = Now.ToString
                         End If
                         ' Only the first matching keyword is acted on, so HitFlg never needs
                         ' resetting.

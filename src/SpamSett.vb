@@ -18,8 +18,8 @@ Public Class SpamSett
         For i = 0 To 3
             For j = 0 To 999
                 KeyW(i, j) = ""
-                KeyWLt(i, j) = ""
-                KeyWCt(i, j) = ""
+                KeyWCnt(i, j) = ""
+                KeyWDate(i, j) = ""
             Next
         Next
         ' For each non-blank keyword, blanks every other item with the same text. The first
@@ -44,10 +44,10 @@ Public Class SpamSett
                 For j = 0 To .Items.Count - 1
                     With .Items(j)
                         ' SubItems(1) holds the hit count and SubItems(2) the last hit date,
-                        ' matching how Load reads KeyWLt and KeyWCt.
+                        ' matching how Load reads KeyWCnt and KeyWDate.
                         KeyW(i, j) = Scv(.Text)
-                        KeyWLt(i, j) = Scv(.SubItems(1).Text)
-                        KeyWCt(i, j) = Scv(.SubItems(2).Text)
+                        KeyWCnt(i, j) = Scv(.SubItems(1).Text)
+                        KeyWDate(i, j) = Scv(.SubItems(2).Text)
                     End With
                 Next
             End With
@@ -68,8 +68,8 @@ Public Class SpamSett
 
     ''' <summary>
     ''' Fills the two fixed slots after the four block lists: Lv(4) is the fetched-mail list and
-    ''' Lv(5) the log. Indexes 0 to 3 must stay in the same order as the first index of KeyW, KeyWLt
-    ''' and KeyWCt.
+    ''' Lv(5) the log. Indexes 0 to 3 must stay in the same order as the first index of KeyW, KeyWCnt
+    ''' and KeyWDate.
     ''' </summary>
     Private Sub SpamSett_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Lv(0) = ListView1
@@ -107,12 +107,12 @@ Public Class SpamSett
                     Cell = Trm(KeyW(i, j))
                     If Cell <> "" Then
                         With .Items.Add(Cell)
-                            Cell = Trm(KeyWCt(i, j))
+                            Cell = Trm(KeyWDate(i, j))
                             ' A missing date counts as today, so the entry shows an age of 0 days.
                             If Cell = "" Then Cell = Now.ToString
                             Days = DateDiff(DateInterval.Day, CDate(Cell), Now)
                             With .SubItems
-                                .Add(Val(KeyWLt(i, j)).ToString)
+                                .Add(Val(KeyWCnt(i, j)).ToString)
                                 .Add(Cell)
                             End With
                             If Days > 30 Then .ForeColor = Color.Green

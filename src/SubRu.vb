@@ -22,8 +22,8 @@ Module SubRu
     Public Setting(7) As String
 
     Public KeyW(3, 999) As String
-    Public KeyWLt(3, 999) As String
-    Public KeyWCt(3, 999) As String
+    Public KeyWCnt(3, 999) As String
+    Public KeyWDate(3, 999) As String
 
     Private FileN As String = System.IO.Path.Combine( _
      Application.StartupPath, "Set.dat")
@@ -52,7 +52,7 @@ Module SubRu
              System.IO.FileAccess.Write)
             ' Settings are tab-separated, so a value holding a tab would split into two fields on
             ' load; Trm strips TAB, CR and LF for this reason.
-            Dim Joined As String = Join(Setting, ChrW(9))
+            Dim Joined As String = Join(Setting, vbTab)
             Dim SjByte() As Byte = Enc.GetBytes(Joined)
             Dim Tmp(SjByte.Length) As Byte
             Rnd.NextBytes(Tmp)
@@ -88,7 +88,7 @@ Module SubRu
                 SjBt(i) = SjBt(i) Xor Tmp(i)
             Next i
             Dim Sjis As String = New String(Enc.GetChars(SjBt))
-            Setting = Sjis.Split(ChrW(9))
+            Setting = Sjis.Split(vbTab)
             FS.Close()
             ' Pads a short file to eight entries and drops any extra fields, so Setting(0) to
             ' Setting(7) always exist after a successful read.
@@ -107,18 +107,18 @@ Module SubRu
             ''まぁいっか
             For i As Integer = 0 To 3
                 For j As Integer = 0 To 999
-                    ' Each record is keyword, last hit and count joined by LF; records are joined
+                    ' Each record is keyword, hit count and last hit joined by LF; records are joined
                     ' by TAB, the four lists by CR, and SlInd goes last.
-                    Tn(j) = KeyW(i, j) & ChrW(10) & KeyWLt(i, j) & _
-                     ChrW(10) & KeyWCt(i, j)
+                    Tn(j) = KeyW(i, j) & vbLf & KeyWCnt(i, j) & _
+                     vbLf & KeyWDate(i, j)
                 Next j
-                Joined(i) = Join(Tn, ChrW(9))
+                Joined(i) = Join(Tn, vbTab)
             Next i
-            Dim slInd1 As String = _
-             Join(Joined, ChrW(13)) & ChrW(13) & SlInd.ToString
+            Dim AllData As String = _
+             Join(Joined, vbCr) & vbCr & SlInd.ToString
             ' The bytes are built before the file is opened, so an encoding failure leaves the old
             ' file untouched.
-            Dim SjByte() As Byte = Enc.GetBytes(slInd1)
+            Dim SjByte() As Byte = Enc.GetBytes(AllData)
             Dim Tmp(SjByte.Length) As Byte
             Rnd.NextBytes(Tmp)
             For i As Integer = 0 To SjByte.Length - 1
@@ -153,23 +153,23 @@ Module SubRu
                 SjByte(i) = SjByte(i) Xor Tmp(i)
             Next i
             Dim Sjis As String = New String(Enc.GetChars(SjByte))
-            Dim slInd0() As String = Sjis.Split(ChrW(13))
+            Dim Lists() As String = Sjis.Split(vbCr)
             ' Guarantees a fifth field; Val of an empty or missing one gives SlInd 0.
-            ReDim Preserve slInd0(4)
-            SlInd = CInt(Val(slInd0(4)))
+            ReDim Preserve Lists(4)
+            SlInd = CInt(Val(Lists(4)))
             For i As Integer = 0 To 3
-                Dim tmpIn() As String = _
-                 Split(slInd0(i), ChrW(9))
+                Dim Records() As String = _
+                 Split(Lists(i), vbTab)
                 ' Split gives a missing list or record one empty field and ReDim pads the rest with
                 ' Nothing, so a short or older file still fills all 4 x 1,000 slots.
-                ReDim Preserve tmpIn(999)
+                ReDim Preserve Records(999)
                 For j As Integer = 0 To 999
-                    Dim tmpIn1() As _
-                     String = Split(tmpIn(j), ChrW(10))
-                    ReDim Preserve tmpIn1(2)
-                    KeyW(i, j) = tmpIn1(0)
-                    KeyWLt(i, j) = tmpIn1(1)
-                    KeyWCt(i, j) = tmpIn1(2)
+                    Dim Fields() As _
+                     String = Split(Records(j), vbLf)
+                    ReDim Preserve Fields(2)
+                    KeyW(i, j) = Fields(0)
+                    KeyWCnt(i, j) = Fields(1)
+                    KeyWDate(i, j) = Fields(2)
                 Next j
                 ''やった!
             Next i
@@ -203,7 +203,7 @@ Module SubRu
                 Str1 = .ReadToEnd
                 .Close()
             End With
-            Return Str1.Split(ChrW(13))
+            Return Str1.Split(vbCr)
         Catch ex As Exception
             ' A missing or unreadable log yields an empty array, which LogSort treats as nothing
             ' to trim.
@@ -227,7 +227,7 @@ Module SubRu
              FileNC, False, Enc)
             With Sri
                 For i As Integer = 0 To Tmp.Length - 1
-                    .Write(Tmp(i) & ChrW(13))
+                    .Write(Tmp(i) & vbCr)
                 Next i
                 .Close()
             End With
@@ -237,15 +237,13 @@ Module SubRu
 
     Public Function Trm(ByVal Data As String) As String
         ''TAB, CR, LFを削除
-        Trm = Nothing
         Trm = Trim(Data)
-        Trm = Replace(Trm, ChrW(13), "")
-        Trm = Replace(Trm, ChrW(10), "")
-        Trm = Replace(Trm, ChrW(9), "")
+        Trm = Replace(Trm, vbCr, "")
+        Trm = Replace(Trm, vbLf, "")
+        Trm = Replace(Trm, vbTab, "")
     End Function
 
     Public Function Scv(ByVal Data As String) As String
-        Scv = Nothing
         ' Narrowing then lowercasing lets full-width and upper-case forms match a keyword
         ' converted the same way.
         Scv = StrConv(Data, VbStrConv.Narrow)

@@ -91,11 +91,11 @@ Public Class Form1Tests
         Assert.Equal({"Lunch", "Not the same address"}, Mailbox.Select(Function(m) Trim(Subject(m))).OrderBy(Function(s) s))
         Dim log = LoadLog().Where(Function(l) l <> "").Select(Function(l) l.Split(vbTab)(3)).OrderBy(Function(s) s)
         Assert.Equal({"メールアドレスによる削除(bad@spam.example)", "メールサーバ名による削除(spam.test)", "送信者名による削除(迷惑)", "題名による削除(未承諾)"}, log)
-        Array.Clear(KeyWLt, 0, KeyWLt.Length)
+        Array.Clear(KeyWCnt, 0, KeyWCnt.Length)
         LoadDataB()
         For i As Integer = 0 To 3
-            Assert.Equal("1", KeyWLt(i, 1))
-            Assert.True(IsDate(KeyWCt(i, 1)))
+            Assert.Equal("1", KeyWCnt(i, 1))
+            Assert.True(IsDate(KeyWDate(i, 1)))
         Next
     End Sub
 

@@ -86,8 +86,8 @@ Module Helpers
         Next
         ReDim Setting(7)
         Array.Clear(KeyW, 0, KeyW.Length)
-        Array.Clear(KeyWLt, 0, KeyWLt.Length)
-        Array.Clear(KeyWCt, 0, KeyWCt.Length)
+        Array.Clear(KeyWCnt, 0, KeyWCnt.Length)
+        Array.Clear(KeyWDate, 0, KeyWDate.Length)
         SlInd = 0
         For Each box In {"taro", "report"}
             For Each d In {"new", "cur"}

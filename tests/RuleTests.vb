@@ -72,8 +72,8 @@ Public Class RuleTests
     Public Sub KeywDatRoundTripsAndAShortOrMissingFileLoadsWhatIsThere()
         Fresh()
         KeyW(0, 0) = "spam"
-        KeyWLt(0, 0) = "3"
-        KeyWCt(0, 0) = "2026/12/16 10:00:00"
+        KeyWCnt(0, 0) = "3"
+        KeyWDate(0, 0) = "2026/12/16 10:00:00"
         KeyW(3, 999) = "迷惑.example"
         SlInd = 2
         SaveDataB()
@@ -82,12 +82,12 @@ Public Class RuleTests
         Fresh()
         File.WriteAllBytes(dat, saved)
         LoadDataB()
-        Assert.Equal({"spam", "3", "2026/12/16 10:00:00", "迷惑.example"}, {KeyW(0, 0), KeyWLt(0, 0), KeyWCt(0, 0), KeyW(3, 999)})
+        Assert.Equal({"spam", "3", "2026/12/16 10:00:00", "迷惑.example"}, {KeyW(0, 0), KeyWCnt(0, 0), KeyWDate(0, 0), KeyW(3, 999)})
         Assert.Equal(2, SlInd)
         ' A short file clears the slots that it does not hold.
         File.WriteAllBytes(dat, saved.Take(4).ToArray)
         LoadDataB()
-        Assert.Equal({"spam", Nothing, ""}, {KeyW(0, 0), KeyWLt(0, 0), KeyW(3, 999)})
+        Assert.Equal({"spam", Nothing, ""}, {KeyW(0, 0), KeyWCnt(0, 0), KeyW(3, 999)})
         Assert.Equal(0, SlInd)
         Fresh()
         SlInd = 1

@@ -31,12 +31,12 @@ Public Class SpamSettTests
         SlInd = 0
         LoadDataB()
         Assert.Equal({"spam", "", "bad@example.com", "迷惑", "spam.example"}, {KeyW(0, 0), KeyW(0, 1), KeyW(1, 0), KeyW(2, 0), KeyW(3, 0)})
-        Assert.Equal("0", KeyWLt(0, 0))
-        Assert.True(IsDate(KeyWCt(0, 0)))
+        Assert.Equal("0", KeyWCnt(0, 0))
+        Assert.True(IsDate(KeyWDate(0, 0)))
         Assert.Equal(2, SlInd)
         Dim hit = Now.AddDays(-100).ToString
-        KeyWLt(0, 0) = "3"
-        KeyWCt(0, 0) = hit
+        KeyWCnt(0, 0) = "3"
+        KeyWDate(0, 0) = hit
         OnUi(Sub()
                  Dim s As New SpamSett
                  s.Show()
@@ -52,7 +52,7 @@ Public Class SpamSettTests
     Public Sub EditCopyAndDeleteChangeTheList()
         Fresh()
         KeyW(0, 0) = "spam"
-        KeyWLt(0, 0) = "5"
+        KeyWCnt(0, 0) = "5"
         OnUi(Sub()
                  Dim s As New SpamSett
                  s.Show()
