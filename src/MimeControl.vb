@@ -9,7 +9,7 @@ Module MimeControl
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function Subject(ByVal Data As String) As String
-        Dim TL As ArrayList = GetSxData("Subject", Data)
+        Dim TL As ArrayList = GetHeaderLines("Subject", Data)
         If TL.Count = 0 Then
             Return "-ERR NoSubject"
         End If
@@ -23,11 +23,11 @@ Module MimeControl
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function FromAdd(ByVal Data As String) As String
-        Dim TL As ArrayList = GetSxData("From", Data)
+        Dim TL As ArrayList = GetHeaderLines("From", Data)
         If TL.Count = 0 Then
             Return "-ERR Address"
         End If
-        Return AdssB(IsoDec(TL))
+        Return AddressOnly(IsoDec(TL))
     End Function
 
     ''' <summary>
@@ -37,11 +37,11 @@ Module MimeControl
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function FromName(ByVal Data As String) As String
-        Dim TL As ArrayList = GetSxData("From", Data)
+        Dim TL As ArrayList = GetHeaderLines("From", Data)
         If TL.Count = 0 Then
             Return "-ERR NoAdress"
         End If
-        Return AdssA(IsoDec(TL))
+        Return NameOnly(IsoDec(TL))
     End Function
 
     Public Function Honbun(ByVal Data As String) As String
@@ -118,17 +118,17 @@ Module MimeControl
             For Count As Integer = 0 To Bt.Length - 1
                 Select Case Soti
                     Case 0
-                        If Bt(Count) = "&H1B" Then
+                        If Bt(Count) = &H1B Then
                             Soti = 1
                         End If
                     Case 1
-                        If Bt(Count) = "&H24" Then
+                        If Bt(Count) = &H24 Then
                             Soti = 2
                         Else
                             Soti = 0
                         End If
                     Case 2
-                        If Bt(Count) = "&H42" Then
+                        If Bt(Count) = &H42 Then
                             Return True
                         Else
                             Soti = 0
@@ -143,22 +143,20 @@ Module MimeControl
     End Function
 
     ''' <summary>
-    ''' サブジェクトをまとめて取得
+    ''' ヘッダをまとめて取得
     ''' </summary>
     ''' <param name="TitleCode">ヘッダタイトル</param>
     ''' <param name="Data">ヘッダデータ</param>
     ''' <returns>取得情報配列</returns>
     ''' <remarks></remarks>
-    Private Function GetSxData(ByVal TitleCode As String, ByVal Data As String) As ArrayList
+    Private Function GetHeaderLines(ByVal TitleCode As String, ByVal Data As String) As ArrayList
         Dim GSx As New ArrayList
         Dim B As String() = Data.Split(vbCr)
         Dim R As String()
         Dim Count As Integer
         Dim C1 As String
-        Dim TL As Integer
         Dim TT As String
         Dim TFlag As Boolean
-        TL = TitleCode.Length
         TT = StrConv(TitleCode, VbStrConv.Lowercase)
         For Count = 0 To B.Length - 1
             R = Split(B(Count), ":", 2)
@@ -189,15 +187,13 @@ Module MimeControl
     ''' <param name="Data">エンコードされたデータ</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function AdssA(ByVal Data As String) As String
+    Private Function NameOnly(ByVal Data As String) As String
         Dim B As String() = Data.Split("<")
-        Dim C As String
         If B.Length <> 2 Then
             Return ""
         End If
         ' The quotes of a quoted display name are not part of the name.
-        C = Trim(Replace(B(0), """", ""))
-        Return C
+        Return Trim(Replace(B(0), """", ""))
     End Function
     ''' <summary>
     ''' アドレスからアドレスのみ取得
@@ -205,14 +201,12 @@ Module MimeControl
     ''' <param name="Data">エンコードされたデータ</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function AdssB(ByVal Data As String) As String
+    Private Function AddressOnly(ByVal Data As String) As String
         Dim B As String() = Data.Split("<")
-        Dim C As String
         If B.Length <> 2 Then
             Return Trim(B(0))
         End If
-        C = Trim(Replace(B(1), ">", ""))
-        Return C
+        Return Trim(Replace(B(1), ">", ""))
 
     End Function
 
