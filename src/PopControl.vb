@@ -1,16 +1,11 @@
 Imports System.Net.Sockets
 Imports System.IO
-Imports System.Text
 Imports System.Threading
 
 Public Class PopControl
     Dim TcpCl As TcpClient
     Dim Strm As NetworkStream
     Dim Enc As System.Text.Encoding = System.Text.Encoding.ASCII 'よくわかんないのでASCII固定
-
-    Public Sub New()
-
-    End Sub
 
     Public PopStart As Boolean '接続開始フラグ
     Public PStop As Integer 'PopStop 一時停止フラグ
@@ -31,7 +26,7 @@ Public Class PopControl
         Try
             Dim Data As String = ""
             Dim TmpH() As String
-            Dim MArr As Long '取得メール数
+            Dim MailCnt As Long '取得メール数
             If Trim(PopServer) = "" Then
                 EndRu("サーバがありません")
                 Return
@@ -69,12 +64,12 @@ Public Class PopControl
                 EndRu("メールが取得できません")
                 Return
             End If
-            TmpH = Split(Data.ToString, " ")
+            TmpH = Split(Data, " ")
             If TmpH.Length = 0 Or TmpH.Length = 1 Then
                 EndRu("メールカウント異常")
                 Return
             End If
-            MArr = Val(TmpH(1))
+            MailCnt = Val(TmpH(1))
             Dim MC As Long
             PStop = 0
             RaiseEvent SendMsgCnt(TmpH(1))
@@ -82,8 +77,8 @@ Public Class PopControl
 
             Loop
             If PStop <> 1 Then
-                For MC = 1 To MArr
-                    RaiseEvent PopMsg(MC.ToString & " / " & MArr.ToString & "受信中")
+                For MC = 1 To MailCnt
+                    RaiseEvent PopMsg(MC.ToString & " / " & MailCnt.ToString & "受信中")
                     Si = Enc.GetBytes("TOP " & MC.ToString & " 1" & vbCrLf)
                     Strm.Write(Si, 0, Si.Length)
                     If Not ReadData(Data, 10000, vbCrLf & "." & vbCrLf) Then
@@ -151,8 +146,7 @@ Public Class PopControl
             Dim Rex As String
 
             Dim Ms As New MemoryStream()
-            Dim SutTi As Stopwatch
-            SutTi = New Stopwatch
+            Dim Watch As New Stopwatch
             Dim TimStrt As Boolean
             Redata = ""
             Do
@@ -162,11 +156,11 @@ Public Class PopControl
                 End If
                 If Not Strm.DataAvailable Then
                     If Not TimStrt Then
-                        SutTi.Reset()
-                        SutTi.Start()
+                        Watch.Reset()
+                        Watch.Start()
                         TimStrt = True
                     Else
-                        If SutTi.ElapsedMilliseconds > R_Time Then
+                        If Watch.ElapsedMilliseconds > R_Time Then
                             Redata = "-ERR TimeOver"
                             Return False
                         End If
